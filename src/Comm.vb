@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 
 Module Comm
     Public Function vbstrlen(ByVal s As String) As Long
-        vbstrlen = Text.Encoding.Default.GetByteCount(s)
+        vbstrlen = System.Text.Encoding.Default.GetByteCount(s)
     End Function
     Public Sub PR(ByVal dbgOutput As String)
         On Error Resume Next
