@@ -8,11 +8,9 @@ Public Class SoftReg_OnLine
     Public Shared s_RegInfo As String = ""
 
     Private m_AppName As String
-    Private m_Version As String
 
     Public Sub New(appName As String, version As String)
         m_AppName = appName
-        m_Version = version
     End Sub
 
     '向注册服务查询本机保存的注册信息，服务回答 OK 才算注册；regInfo 为服务的回答或连不上的原因
