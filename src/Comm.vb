@@ -50,7 +50,7 @@ Module Comm
             Dim objFolders As New System.IO.DirectoryInfo(dPath)
             arrFolders = objFolder.GetDirectories '获取所有子文件夹
             For Each objfolder2 As System.IO.DirectoryInfo In arrFolders
-                CopyFolder(objfolder2.FullName, dPath & "\" & objfolder2.Name)
+                If Not CopyFolder(objfolder2.FullName, dPath & "\" & objfolder2.Name) Then Return False
             Next
             kTag = True
         Catch ex As Exception

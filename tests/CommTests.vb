@@ -20,6 +20,9 @@ Public Class CommTests
         Assert.True(CopyFolder(src, dst))
         Assert.Equal("a", File.ReadAllText(Path.Combine(dst, "a.txt")))
         Assert.Equal("b", File.ReadAllText(Path.Combine(dst, "sub", "b.txt")))
+        Using locked As New FileStream(Path.Combine(src, "sub", "b.txt"), FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            Assert.False(CopyFolder(src, dst))
+        End Using
     End Sub
 
     <Fact>
