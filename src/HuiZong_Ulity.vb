@@ -73,16 +73,16 @@ Module HuiZong_Ulity
         locaFwn = System.IO.Path.GetFileName(fp)
         locaSht = ws.Name
 
-        extFwn = System.IO.Path.GetFileName(fp).Replace(strAppSpcCharPicker.strAPPIgnoredChar,
-                                                                  strAppSpcCharPicker.strAPPReplaceStr)
+        extFwn = System.IO.Path.GetFileName(fp).Replace(strAppSpcCharPicker.strAPPQuoteChar,
+                                                                  strAppSpcCharPicker.strAPPEscapedQuote)
 
-        localDir = System.IO.Path.GetDirectoryName(fp).Replace(strAppSpcCharPicker.strAPPIgnoredChar,
-                                                             strAppSpcCharPicker.strAPPReplaceStr)
-        extSht = ws.Name.Replace(strAppSpcCharPicker.strAPPIgnoredChar, strAppSpcCharPicker.strAPPReplaceStr)
+        localDir = System.IO.Path.GetDirectoryName(fp).Replace(strAppSpcCharPicker.strAPPQuoteChar,
+                                                             strAppSpcCharPicker.strAPPEscapedQuote)
+        extSht = ws.Name.Replace(strAppSpcCharPicker.strAPPQuoteChar, strAppSpcCharPicker.strAPPEscapedQuote)
 
 
-        linkText = "=INDIRECT(""'" & localDir & "\[" & extFwn & "]" & extSht & strAppSpcCharPicker.strAPPIgnoredChar
-        linkFileName = fp & strAppSpcCharPicker.strAPPReplaceChar & extSht & strAppSpcCharPicker.strAPPIgnoredChar
+        linkText = "=INDIRECT(""'" & localDir & "\[" & extFwn & "]" & extSht & strAppSpcCharPicker.strAPPQuoteChar
+        linkFileName = fp & strAppSpcCharPicker.strAPPLinkSheetStart & extSht & strAppSpcCharPicker.strAPPQuoteChar
         linkWsName = "" & locaFwn & "!" & locaSht & ""
         linkFormular = "=HYPERLINK(""" & linkFileName & """," & """" & linkWsName & """" & ")"
 
@@ -101,16 +101,16 @@ Module HuiZong_Ulity
  
         ' The directory, file name and sheet name get the same substitution, so every part of the
         ' reference is escaped alike.
-        extFwn = System.IO.Path.GetFileName(fp).Replace(strAppSpcCharPicker.strAPPIgnoredChar,
-                                                               strAppSpcCharPicker.strAPPReplaceStr)
-        extSht = ws.Name.Replace(strAppSpcCharPicker.strAPPIgnoredChar, strAppSpcCharPicker.strAPPReplaceStr)
+        extFwn = System.IO.Path.GetFileName(fp).Replace(strAppSpcCharPicker.strAPPQuoteChar,
+                                                               strAppSpcCharPicker.strAPPEscapedQuote)
+        extSht = ws.Name.Replace(strAppSpcCharPicker.strAPPQuoteChar, strAppSpcCharPicker.strAPPEscapedQuote)
 
-        localDir = System.IO.Path.GetDirectoryName(fp).Replace(strAppSpcCharPicker.strAPPIgnoredChar,
-                                                         strAppSpcCharPicker.strAPPReplaceStr)
+        localDir = System.IO.Path.GetDirectoryName(fp).Replace(strAppSpcCharPicker.strAPPQuoteChar,
+                                                         strAppSpcCharPicker.strAPPEscapedQuote)
 
         Dim wsLink As String
 
-        wsLink = "=" & "INDIRECT(" & "'" & localDir & "\" & extFwn & strAppSpcCharPicker.strAPPReplaceChar & extSht & strAppSpcCharPicker.strAPPIgnoredChar
+        wsLink = "=" & "INDIRECT(" & "'" & localDir & "\" & extFwn & strAppSpcCharPicker.strAPPLinkSheetStart & extSht & strAppSpcCharPicker.strAPPQuoteChar
 
         Return wsLink
 
@@ -133,14 +133,14 @@ Module HuiZong_Ulity
         locaFwn = System.IO.Path.GetFileName(fp)
         locaSht = ws.Name
 
-        extFwn = System.IO.Path.GetFileName(fp).Replace(strAppSpcCharPicker.strAPPIgnoredChar,
-                                                                 strAppSpcCharPicker.strAPPReplaceStr)
-        extSht = ws.Name.Replace(strAppSpcCharPicker.strAPPIgnoredChar, strAppSpcCharPicker.strAPPReplaceStr)
+        extFwn = System.IO.Path.GetFileName(fp).Replace(strAppSpcCharPicker.strAPPQuoteChar,
+                                                                 strAppSpcCharPicker.strAPPEscapedQuote)
+        extSht = ws.Name.Replace(strAppSpcCharPicker.strAPPQuoteChar, strAppSpcCharPicker.strAPPEscapedQuote)
 
 
         ' The link target keeps the raw path but uses the escaped sheet name. The shown text,
         ' built next, uses the unescaped "file!sheet".
-        linkText = "" & fp & strAppSpcCharPicker.strAPPReplaceChar & extSht & strAppSpcCharPicker.strAPPIgnoredChar & ""
+        linkText = "" & fp & strAppSpcCharPicker.strAPPLinkSheetStart & extSht & strAppSpcCharPicker.strAPPQuoteChar & ""
         linkFileName = "" & locaFwn & "!" & locaSht & ""
         ' Doubled quotes in VB give single quotes inside the formula, around both HYPERLINK
         ' arguments.
@@ -178,7 +178,7 @@ Module HuiZong_Ulity
 
         ' The name is split at the last separator. With no separator, the whole name is the base
         ' and the extension is empty.
-        loc = fn.LastIndexOf(strAppSpcCharPicker.strAPPIgnoredChar1)
+        loc = fn.LastIndexOf(strAppSpcCharPicker.strAPPExtSeparator)
         If loc >= 0 Then
             fileName = fn.Substring(0, loc)
             fileExt = fn.Substring(loc)
@@ -191,8 +191,8 @@ Module HuiZong_Ulity
         bIsFined = False
         ' Suffixes 1 to 100 are tried, and the first free one wins.
         For i = 1 To 100
-            If (System.IO.File.Exists(System.IO.Path.Combine(dir, fileName & strAppSpcCharPicker.strAPPIgnoredChar & i.ToString() & fileExt)) = False) Then
-                genfn = fileName & strAppSpcCharPicker.strAPPIgnoredChar & i.ToString() & fileExt
+            If (System.IO.File.Exists(System.IO.Path.Combine(dir, fileName & strAppSpcCharPicker.strAPPQuoteChar & i.ToString() & fileExt)) = False) Then
+                genfn = fileName & strAppSpcCharPicker.strAPPQuoteChar & i.ToString() & fileExt
                 bIsFined = True
                 Exit For
             End If
@@ -200,7 +200,7 @@ Module HuiZong_Ulity
 
         If (bIsFined = False) Then
             ' The timestamp name is not checked for existence.
-            genfn = fileName & System.DateTime.Now.ToString(strAppSpcCharPicker.strAPPIgnoredChar1fIgnoredChar) & fileExt
+            genfn = fileName & System.DateTime.Now.ToString(strAppSpcCharPicker.strAPPTimeStampFormat) & fileExt
 
         End If
 
