@@ -34,13 +34,13 @@ Module HuiZong_Ulity
                 ' When dirAsc is False, eRow counts up from the bottom. For example, with 200 used
                 ' rows and eRow 3, the range ends at used row 198.
                 If dirAsc = False Then
-                    rngS = ws.UsedRange.Rows(ws.UsedRange.Rows.Count - eRow + 1)
+                    rngE = ws.UsedRange.Rows(ws.UsedRange.Rows.Count - eRow + 1)
                 Else
-                    rngS = ws.UsedRange.Rows(eRow)
+                    rngE = ws.UsedRange.Rows(eRow)
                 End If
 
-                rngE = ws.UsedRange.Rows(sRow)
-                rngTemp = ws.Range(rngE, rngS)
+                rngS = ws.UsedRange.Rows(sRow)
+                rngTemp = ws.Range(rngS, rngE)
                 If (isOnlyUsedRange = True) Then
                     rngTemp = ws.Application.Intersect(rngTemp, ws.UsedRange)
                 End If
