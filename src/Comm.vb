@@ -23,7 +23,7 @@ Module Comm
     '检查控制键是否按下
     Public Function IsCtrlON() As Boolean
         On Error Resume Next
-        Dim toSee As Long = GetAsyncKeyState(17)
+        Dim toSee As Long = GetAsyncKeyState(Keys.ControlKey)
         PR("IsCtrlON 是否按下了Strl键: " & toSee)
         If toSee And &H8000 Then
             Return True
@@ -47,7 +47,6 @@ Module Comm
             Next
             '迭代源文件夹下的所有文件夹
             Dim arrFolders() As System.IO.DirectoryInfo
-            Dim objFolders As New System.IO.DirectoryInfo(dPath)
             arrFolders = objFolder.GetDirectories '获取所有子文件夹
             For Each objfolder2 As System.IO.DirectoryInfo In arrFolders
                 If Not CopyFolder(objfolder2.FullName, dPath & "\" & objfolder2.Name) Then Return False

@@ -94,8 +94,6 @@ Module HuiZong_Ulity
         On Error Resume Next
 
         Dim localDir As String
-        Dim locaFwn As String '本地文件名字
-        Dim locaSht As String '本地表名字
         Dim extFwn As String '外部文件名字
         Dim extSht As String '外部文件表名字
  
@@ -123,7 +121,6 @@ Module HuiZong_Ulity
         On Error Resume Next
         Dim locaFwn As String '本地文件名字
         Dim locaSht As String '本地表名字
-        Dim extFwn As String '外部文件名字
         Dim extSht As String '外部文件表名字
 
         Dim linkText As String
@@ -133,8 +130,6 @@ Module HuiZong_Ulity
         locaFwn = System.IO.Path.GetFileName(fp)
         locaSht = ws.Name
 
-        extFwn = System.IO.Path.GetFileName(fp).Replace(strAppSpcCharPicker.strAPPQuoteChar,
-                                                                 strAppSpcCharPicker.strAPPEscapedQuote)
         extSht = ws.Name.Replace(strAppSpcCharPicker.strAPPQuoteChar, strAppSpcCharPicker.strAPPEscapedQuote)
 
 
@@ -142,7 +137,7 @@ Module HuiZong_Ulity
         ' built next, uses the unescaped "file!sheet".
         linkText = "" & fp & strAppSpcCharPicker.strAPPLinkSheetStart & extSht & strAppSpcCharPicker.strAPPQuoteChar & ""
         linkFileName = "" & locaFwn & "!" & locaSht & ""
-        ' Doubled quotes in VB give single quotes inside the formula, around both HYPERLINK
+        ' Doubled quotes in VB give one double quote inside the formula, around both HYPERLINK
         ' arguments.
         linkFormular = "=HYPERLINK(""" & linkText & """," & """" & linkFileName & """" & ")"
 
