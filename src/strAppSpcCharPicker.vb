@@ -1,6 +1,6 @@
 '拼接 Excel 引用和文件名时用到的特殊字符
 Module strAppSpcCharPicker
-    '引用中文件名、表名里要转义的单引号，也是带引号表名的结束符
+    '引用中文件名、表名里要转义的单引号，也是带引号表名的结束符；GenNearlyFileName 用它隔开文件名和序号
     Public Const strAPPQuoteChar As String = "'"
     'Excel 在带引号的名字里把单引号写成两个
     Public Const strAPPEscapedQuote As String = "''"
